@@ -144,6 +144,7 @@ Partial Public Class Form1
     ''' other result codes can.
     ''' </summary>
     Const RF_ANS_NG As Short = 256  ''返事なし
+    Const SOFTWARE_NG As Short = RF_ANS_NG  ''通信異常
 
     Const PrmStrError As String = "ERROR"
     ''' <summary>
