@@ -35,6 +35,15 @@ Partial Public Class Form1
         TabControl1.SelectedTab = CombSound
         init_set_value()
     End Sub
+
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        '受信バッファと送信パケットの確保
+        UartVal = Enumerable.Repeat((CByte(0)), 300).ToArray
+        BinUartVal = Enumerable.Repeat((CByte(0)), 300).ToArray
+        OutBuff1 = Enumerable.Repeat((CByte(0)), 264).ToArray
+        '音声データ変数初期化
+        SoundFileAll_Init()
+    End Sub
     '特殊処理に使用する値の初期設定
     Private Sub init_set_value()
         '０を初期値に

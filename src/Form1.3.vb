@@ -458,7 +458,7 @@ Partial Public Class Form1
 
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim ret_state As Short
 
         TabControl1.Enabled = False

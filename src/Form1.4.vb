@@ -995,7 +995,7 @@ Exit_Int:
         End If
     End Sub
 
-    Private Sub txtSound002_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtSound002.DragEnter
+    Private Sub txtSound002_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtSound002.DragEnter, txtSound003.DragEnter
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
 
