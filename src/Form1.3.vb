@@ -58,7 +58,7 @@ Partial Public Class Form1
                             ' L10–L18 at indexes 0–8.
                             CH_Name.SelectedIndex = (BinUartVal(1) * 10) + BinUartVal(2) - 10
                         Else
-                            CH_Name.SelectedIndex = CByte(BinUartVal(1) + BinUartVal(2)) - 3
+                            CH_Name.SelectedIndex = (BinUartVal(1) * 10) + BinUartVal(2) - 3
                         End If
                     End If
 

@@ -114,6 +114,10 @@ Partial Class Form1
         Me.Ver_Text.Text = "              "
         Me.Ver_Text.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
+        'MSComm1
+        '
+        Me.MSComm1.ReadTimeout = 500
+        '
         'CH_Name
         '
         Me.CH_Name.BackColor = System.Drawing.SystemColors.Window

@@ -43,9 +43,46 @@ Friend Class WorkFolder
         Directory.SetCurrentDirectory(Path)
     End Sub
 
-    Sub Dispose() Implements IDisposable.Dispose
+    Overridable Sub Dispose() Implements IDisposable.Dispose
         Directory.SetCurrentDirectory(previous)
         Directory.Delete(Path, True)
+    End Sub
+
+End Class
+
+' A serial line in the working folder, COM1 at the program's end, as socat makes it, with the
+' radio stand-in on its other end when asked for.
+Friend Class RadioLine
+    Inherits WorkFolder
+
+    ReadOnly processes As New List(Of Process)
+
+    Sub New(Optional ByVal withRadio As Boolean = True)
+        Start("socat", "pty,raw,echo=0,link=COM1 pty,raw,echo=0,link=RADIO")
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Do Until File.Exists(System.IO.Path.Combine(Path, "COM1")) AndAlso File.Exists(System.IO.Path.Combine(Path, "RADIO"))
+            If waited.Elapsed.TotalSeconds > 10 Then Throw New TimeoutException("socat made no line")
+            Threading.Thread.Sleep(50)
+        Loop
+        If withRadio Then
+            Dim radio As Process = Start("mono", """" & Environment.GetEnvironmentVariable("RADIO") & """ RADIO")
+            If radio.StandardOutput.ReadLine() <> "ready" Then Throw New InvalidOperationException("the radio did not start")
+        End If
+    End Sub
+
+    Function Start(ByVal program As String, ByVal arguments As String) As Process
+        Dim info As New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Path}
+        Dim started As Process = Process.Start(info)
+        processes.Add(started)
+        Return started
+    End Function
+
+    Overrides Sub Dispose()
+        For Each started As Process In processes
+            If Not started.HasExited Then started.Kill()
+            started.WaitForExit()
+        Next
+        MyBase.Dispose()
     End Sub
 
 End Class
