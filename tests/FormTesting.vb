@@ -22,6 +22,10 @@ Friend Module FormTesting
         Return target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(target)
     End Function
 
+    Sub SetPrivate(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(target, value)
+    End Sub
+
     ' Raises the box's DragEnter as a drag over it would, and returns the effect the handler chose.
     Function DragEnter(ByVal box As Control, ByVal data As IDataObject) As DragDropEffects
         Dim e As New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
