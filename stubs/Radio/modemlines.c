@@ -21,7 +21,7 @@ int ioctl(int fd, unsigned long request, ...)
     if (!real)
         real = (int (*)(int, unsigned long, void *))dlsym(RTLD_NEXT, "ioctl");
     int result = real(fd, request, bits);
-    if (result == 0 || errno != ENOTTY)
+    if (result != -1 || errno != ENOTTY)
         return result;
     switch (request) {
     case TIOCMGET: *bits = lines; return 0;
