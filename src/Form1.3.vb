@@ -687,7 +687,7 @@ Partial Public Class Form1
     End Function
 
     Private Sub Simp_Rb_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Simp_Rb.CheckedChanged
-        AddHandler Simp_Rb.CheckedChanged, AddressOf init_ch_name_index
+        init_ch_name_index(sender, e)
         CH_Sub_Name.Clear()
     End Sub
 
@@ -695,7 +695,9 @@ Partial Public Class Form1
         Dim ch_num As Short
         Dim put_msg As String
 
+        RemoveHandler CH_Name.SelectedIndexChanged, AddressOf TX_freq_txet
         AddHandler CH_Name.SelectedIndexChanged, AddressOf TX_freq_txet
+        RemoveHandler CH_Name.SelectedIndexChanged, AddressOf RX_freq_txet
         AddHandler CH_Name.SelectedIndexChanged, AddressOf RX_freq_txet
         CH_Name.DropDownStyle = ComboBoxStyle.DropDownList
         CH_Sub_Name.Enabled = False

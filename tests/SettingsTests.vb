@@ -83,6 +83,16 @@ Public Class SettingsTests
             Assert.Equal("69.3Hz", form.GROUP_Freq.Text)
             form.GR_Name.SelectedIndex = 0
             Assert.Equal("", form.GROUP_Freq.Text)
+
+            ' Every toggle rebuilds the channel list once, however often it was toggled before.
+            Dim changes As Integer = 0
+            AddHandler form.CH_Name.SelectedIndexChanged, Sub() changes += 1
+            form.Simp_Rb.Checked = True
+            Dim oneRebuild As Integer = changes
+            form.Semi_Rb.Checked = True
+            form.Simp_Rb.Checked = True
+            Assert.Equal(3 * oneRebuild, changes)
+            Assert.Equal("L01 422.2000MHz 422.2000MHz", shown(0))
         End Using
     End Sub
 
