@@ -30,6 +30,13 @@ Public Class VoiceTests
         FormTesting.CallPrivate(form, "setSoundCode")
     End Sub
 
+    ' Runs the steps that cmdWriteSound_Click takes after its size check, in its order, and returns
+    ' the result of each.
+    Shared Function WriteAsTheButtonDoes(ByVal form As Form1) As Short()
+        Return {FormTesting.CallPrivate(form, "SoundModelCheck"), FormTesting.CallPrivate(form, "SoundErase"),
+                FormTesting.CallPrivate(form, "SoundWrite", 0, 0), FormTesting.CallPrivate(form, "SoundCheckSum")}
+    End Function
+
     <Fact>
     Public Sub GoodFileStoresItsBytesAndIndexRecord()
         Using folder As New WorkFolder(), form As Form1 = FormTesting.Shown()
@@ -72,10 +79,7 @@ Public Class VoiceTests
             LoadAsOpened(form, VoiceFile("first", RadioHeader, data, data), VoiceFile("second", RadioHeader, "0x7E,0x00,"))
             Assert.Equal("second", form.txtSound002.Text)
             Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundSizeCheck"))
-            Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundModelCheck"))
-            Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundErase"))
-            Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundWrite", 0, 0))
-            Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundCheckSum"))
+            Assert.Equal(New Short() {0, 0, 0, 0}, WriteAsTheButtonDoes(form))
         End Using
     End Sub
 
@@ -83,10 +87,7 @@ Public Class VoiceTests
     Public Sub ChecksumFailsForAnotherFlashSize()
         Using line As New RadioLine(), form As Form1 = FormTesting.Shown()
             LoadAsOpened(form, VoiceFile("other", "Al_Voice_Section_3801001380000_MN_DKPN02_", "0x01,0x02,"))
-            Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundModelCheck"))
-            Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundErase"))
-            Assert.Equal(0S, FormTesting.CallPrivate(form, "SoundWrite", 0, 0))
-            Assert.Equal(1S, FormTesting.CallPrivate(form, "SoundCheckSum"))
+            Assert.Equal(New Short() {0, 0, 0, 1}, WriteAsTheButtonDoes(form))
         End Using
     End Sub
 
