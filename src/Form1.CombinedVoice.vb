@@ -283,8 +283,6 @@ Exit_Int:
     Private Function SetSoundSection(ByVal strLine As String) As Short
         Dim TempTotalSize, SoundMode, SectionSize, SectionSize2 As Integer
 
-        Dim strTemp As String
-        strTemp = "&H" & Mid(strLine, 1, 6)
         TempTotalSize = Val("&H" & Mid(strLine, 1, 6))
 
         If SoundCombFile = False Then
@@ -451,11 +449,6 @@ SelDataErrorProc:
 
         '''''''''''''''''''''checksum-buf計算用
         Dim TempSoundBufData As Integer
-        TempSoundBufData = 0
-        TempSoundBufData += SoundReadState(17)
-        TempSoundBufData = (TempSoundBufData * SOUND_NUMBER) + SoundReadState(18)
-        TempSoundBufData = (TempSoundBufData * SOUND_NUMBER) + SoundReadState(19)
-        TempSoundBufData = (TempSoundBufData * SOUND_NUMBER) + SoundReadState(20)
         SoundSetSum += ReadSum
         TempSoundBufData = 0
         ' The record checksum feeds SoundStateSum, which setSoundCode folds into SoundSetCode.
@@ -569,7 +562,6 @@ Exit_Int:
         Dim RetSize As Integer
         Dim Command, RcvSize As Short
         Dim BerVal, MaxVal As Integer
-        Dim i As Boolean
 
 
         SetBaudRat(115200)
@@ -586,7 +578,7 @@ Exit_Int:
         If SoundSectionFlg <> True Then
             MaxVal = 100
             BerVal = 50
-            i = True '全体消去
+            '全体消去
         Else
             ' Without a loaded section the bar runs 0..100. Otherwise it is scaled to the flash
             ' size.
@@ -655,7 +647,7 @@ Exit_Int:
         Dim RetSize As Integer
         Dim Command, RcvSize, Count, ResCount As Short
         Dim SumReadCode As Integer
-        Dim BerVal, MaxVal, FullVal As Integer
+        Dim MaxVal, FullVal As Integer
         Dim ReadVal As Integer
         Dim i As Short
         Dim ErrCode As Short
@@ -695,7 +687,6 @@ Exit_Int:
 
 
         FullVal = SoundSetSize
-        BerVal = FullVal - ReadVal '残容量
         ' A nonzero FractionSize makes only the first packet that size. Count is cleared after
         ' that packet, so later packets go back to full chunks.
         If FractionSize <> 0 Then Count = 1 Else Count = 0 'SD破損回復用フラグ

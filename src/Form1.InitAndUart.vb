@@ -325,12 +325,11 @@ Partial Public Class Form1
 
         'リストアップ
         For i = 1 To 15
-            ' For i from 11 to 15, Power runs from 1 to 5. With Option Strict Off, Power * 9 plus
-            ' the text of i is numeric addition: 1*9+11 = 20 up to 5*9+15 = 60. The list is 01 to
-            ' 10 minutes, then 20, 30, 40, 50 and 60.
+            ' For i from 11 to 15, Power runs from 1 to 5, so Power * 9 + i runs from 1*9+11 = 20 up
+            ' to 5*9+15 = 60. The list is 01 to 10 minutes, then 20, 30, 40, 50 and 60.
             If i >= 11 Then
                 Power = Power + 1
-                DummyVal = CStr(Power * 9 + (i.ToString)) + "分"
+                DummyVal = CStr(Power * 9 + i) + "分"
             ElseIf i < 10 Then
                 DummyVal = "0" + i.ToString + "分"
             Else

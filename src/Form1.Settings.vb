@@ -7,7 +7,6 @@ Partial Public Class Form1
         '**************************************************
         ' UART受話データを比較、コントロールに反映
         '**************************************************
-        Dim idx As Byte
 
         ' Only read replies update controls. The buffers are cleared after every call, write or
         ' read, so data from one item never carries into the next. BinUartVal bytes are treated as
@@ -22,7 +21,7 @@ Partial Public Class Form1
                         ' gives 19, matching the simplex list order.
                         If StrUartVal = "L" Then
                             ' A reply of 00 gives -1, which clears the selection.
-                            CH_Name.SelectedIndex = CByte(BinUartVal(1) + BinUartVal(2)) - 1
+                            CH_Name.SelectedIndex = BinUartVal(1) + BinUartVal(2) - 1
                         Else
                             '数字を取得、Indexを戻す
                             'Turbo　AP対策で暫定対応
@@ -507,11 +506,7 @@ Partial Public Class Form1
         ' ***********************************
         ' ''UARTセット文字列変換
         ' ***********************************
-        Dim idx As Short
         Dim SetItemBuff As String
-        Dim UartStr As String
-        Dim delimit As Char()
-        Dim end_idx As Short
 
         SetItemBuff = ""
 
@@ -556,10 +551,9 @@ Partial Public Class Form1
                         SetItemBuff = "AL~INDNUM00"
                     Else
                         SetItemBuff = "AL~INDNUM" & Ind_Number.SelectedItem
-                        UartStr = SetItemBuff
                         ' The trailing 番 is stripped so only the number is sent; an item "05番"
                         ' would send AL~INDNUM05.
-                        SetItemBuff = UartStr.TrimEnd("番")
+                        SetItemBuff = SetItemBuff.TrimEnd("番")
                     End If
                 Case 4 '工配コンプレッサオン/オフ
                     If Comp_Set.SelectedIndex = 0 Then
@@ -616,9 +610,7 @@ Partial Public Class Form1
                         SetItemBuff = "AL~TEMPLOWTM0" & Temp_Low_Tm.SelectedIndex + 1
                     Else
                         SetItemBuff = "AL~TEMPLOWTM" & Temp_Low_Tm.SelectedItem
-
-                        UartStr = SetItemBuff
-                        SetItemBuff = UartStr.TrimEnd("分")
+                        SetItemBuff = SetItemBuff.TrimEnd("分")
                     End If
                 Case 14
                     If Tone_Margin.SelectedIndex = 0 Then
@@ -845,7 +837,6 @@ Partial Public Class Form1
     Private Sub GROUP_freq_txet(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim put_msg As String
         Dim group_idx As Short
-        Dim group_str As String
         Dim group_unit As String
 
         GROUP_Freq.ReadOnly = True
