@@ -241,7 +241,7 @@ Exit_Int:
         txtSound001.AllowDrop = True
         txtSound002.AllowDrop = False
         txtSound003.AllowDrop = False
-        strCmbFileName = Enumerable.Repeat("", 3).ToArray
+        strCmbFileName = Enumerable.Repeat("", SOUND_CMB_LIMIT_NUMBER).ToArray
         SoundReadState = Enumerable.Repeat(CByte(0), SOUND_STATE_BIT).ToArray 'Arrayデータを初期化
         ReDim SoundFileState(SOUND_NUMBER - 1, SOUND_STATE_BIT - 1)
         SoundWriteData = Enumerable.Repeat(CByte(0), SOUND_MAX_SIZE).ToArray 'Arrayデータを初期化
@@ -294,7 +294,7 @@ Exit_Int:
             ' the range checks below.
             SoundMode = Val("&H" & Mid(strLine, 7, 1))
             SectionSize = Val("&H" & Mid(strLine, 8, 6))
-            If SoundMode > 3 Or SoundMode <= 0 Then GoTo SizeOverErrorProc
+            If SoundMode > SOUND_CMB_LIMIT_NUMBER Or SoundMode <= 0 Then GoTo SizeOverErrorProc
         End If
 
         SectionSize2 = TempTotalSize - SectionSize
@@ -592,20 +592,20 @@ Exit_Int:
         ' Every text command here expects a reply of RcvSize = Command + 4 bytes, and Command
         ' equals the sent length including CR. A shorter reply is a failure.
         RcvSize = 17
-        OutBuffStr = "AL~SDCONNECT" & Chr(&HD)
+        OutBuffStr = "AL~SDCONNECT" & vbCr
         RetSize = SendAscData(Command, RcvSize, 1)
         If RetSize < RcvSize Then GoTo SoundErase_ng '(Ret_NG)
 
         'OK: 1 NG:C, SDWRITEOK 0 NG 1
         ErrCode = RfOKorNG(Command)
         ' The connect command succeeds on code 3, unlike the others, which expect 0.
-        If ErrCode <> 3 Then GoTo SoundErase_ng '(Ret_NG)
+        If ErrCode <> RF_VAL_CT Then GoTo SoundErase_ng '(Ret_NG)
 
         ProgWriteBerState(BerVal, MaxVal)
 
         Command = 21
         RcvSize = 25
-        OutBuffStr = "AL~SDCMB_BLOCK_ERASE" & Chr(&HD)
+        OutBuffStr = "AL~SDCMB_BLOCK_ERASE" & vbCr
         RetSize = SendAscData(Command, RcvSize, 60)
         If RetSize < RcvSize Then GoTo SoundErase_ng '(Ret_NG)
 
@@ -668,7 +668,7 @@ Exit_Int:
 
         Command = 11
         RcvSize = 15
-        OutBuffStr = "AL~SDWRITE" & Chr(&HD)
+        OutBuffStr = "AL~SDWRITE" & vbCr
         RetSize = SendAscData(Command, RcvSize, 1)
         If RetSize < RcvSize Then GoTo SoundWrite_ng
 
@@ -748,7 +748,7 @@ Exit_Int:
                     '受信データあり
                     '0XC:ACK
                     ErrCode = RfOKorNG(Command)
-                    If ErrCode = &H5 Then Exit Do
+                    If ErrCode = RF_VAL_PG Then Exit Do
                 End If
 
                 ResCount += 1
@@ -810,7 +810,7 @@ Exit_Int:
                 ElseIf RetSize < RcvSize Then
                 Else
                     ErrCode = RfOKorNG(Command)
-                    If ErrCode = &H5 Then Exit Do
+                    If ErrCode = RF_VAL_PG Then Exit Do
 
                 End If
 
@@ -884,7 +884,7 @@ Exit_Int:
 
         Command = 9
         RcvSize = 13
-        OutBuffStr = "AL~SDSUM" & Chr(&HD)
+        OutBuffStr = "AL~SDSUM" & vbCr
         RetSize = SendAscData(Command, RcvSize, 1)
         If RetSize < RcvSize Then GoTo SoundCheckSum_ng
 

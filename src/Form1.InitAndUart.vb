@@ -38,8 +38,8 @@ Partial Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         '受信バッファと送信パケットの確保
-        UartVal = Enumerable.Repeat((CByte(0)), 300).ToArray
-        BinUartVal = Enumerable.Repeat((CByte(0)), 300).ToArray
+        UartVal = Enumerable.Repeat(CByte(0), INBUFF_SIZE).ToArray
+        BinUartVal = Enumerable.Repeat(CByte(0), INBUFF_SIZE).ToArray
         OutBuff1 = Enumerable.Repeat((CByte(0)), 264).ToArray
         '音声データ変数初期化
         SoundFileAll_Init()
@@ -458,7 +458,7 @@ L10:
         Dim rdval As Integer = 0
         Dim SendValLength As Short '送信
         Dim rcvValLength As Short '受け取る一覧の長さ
-        InBuff = Enumerable.Repeat(Of Byte)(0, 300).ToArray()
+        InBuff = Enumerable.Repeat(Of Byte)(0, INBUFF_SIZE).ToArray()
         '受信バッファのクリア
         MSComm1.DiscardInBuffer()
         '送信バッファにおいては気持ちクリア
@@ -495,7 +495,7 @@ L10:
         '受信したデータの数を取得 在庫数の中身を入れておく
         rdval = MSComm1.BytesToRead
 
-        If rdval > 300 Then
+        If rdval > INBUFF_SIZE Then
             SendBinData = -1
         Else
             '受信データの取得
@@ -516,7 +516,7 @@ L10:
         Dim rdval As Integer = 0
         ' InBuff is replaced with 300 zero bytes on every call, so bytes from an earlier reply
         ' cannot satisfy the pattern checks in RfOKorNG.
-        InBuff = Enumerable.Repeat(Of Byte)(0, 300).ToArray()
+        InBuff = Enumerable.Repeat(Of Byte)(0, INBUFF_SIZE).ToArray()
         '受信バッファのクリア
         MSComm1.DiscardInBuffer()
         '送信バッファにおいては気持ちクリア
@@ -544,7 +544,7 @@ L10:
 
         ' InBuff holds 300 bytes, so a larger count returns -1 without reading. The unread bytes
         ' stay in the port until the next call discards them.
-        If rdval > 300 Then
+        If rdval > INBUFF_SIZE Then
             SendAscData = -1
         Else
             '受信データの取得
@@ -567,52 +567,52 @@ L10:
         Dim CmdLen As Byte = intUartAnswerByte - 3
         '正しく出来た場合
         If (InBuff(intTopSuffix) = 79) And (InBuff(intTopSuffix + 1) = 75) And (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10) Then
-            ans = 0
+            ans = RF_VAL_OK
             '正しい事が出来なかった場合(LB1-B-非設定-BテーブルD-FF): 再度,書き込みを促す
         ElseIf (InBuff(intTopSuffix) = 78) And (InBuff(intTopSuffix + 1) = 71) And (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10) Then
-            ans = 1
+            ans = RF_VAL_NG
             '正しい事が出来なかった場合（ユーザーゾーン消去時にCTコマンドに対してEDが返ってきた場合）
         ElseIf (InBuff(intTopSuffix) = 69) And (InBuff(intTopSuffix + 1) = 68) And (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10) Then
-            ans = 2
+            ans = RF_VAL_ED
             '正しい事が出来なかった場合（バッファがいっぱいになった）
         ElseIf (InBuff(intTopSuffix) = 67) And (InBuff(intTopSuffix + 1) = 84) And (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10) Then
-            ans = 3
+            ans = RF_VAL_CT
             '正しい事が出来なかった場合（２次元的に間違い）
         ElseIf (InBuff(intTopSuffix) = 80) And (InBuff(intTopSuffix + 1) = 71) And (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10) Then
-            ans = 5
+            ans = RF_VAL_PG
         ElseIf (InBuff(intTopSuffix) = 77) And (InBuff(intTopSuffix + 1) = 78) And (InBuff(intTopSuffix + 2) = 95) And (InBuff(intTopSuffix + 3) = 68) And (InBuff(intTopSuffix + 4) = 75) And (InBuff(intTopSuffix + 5) = 80) And (InBuff(intTopSuffix + 6) = 78) And (InBuff(intTopSuffix + 7) = 48) And (InBuff(intTopSuffix + 8) = 50) And (InBuff(intTopSuffix + 9) = 95) And (InBuff(intTopSuffix + 10) = 13) And (InBuff(intTopSuffix + 11) = 10) Then
-            ans = 0
+            ans = RF_VAL_OK
             'シリアル番号確認後の準備期間確認
         ElseIf ((((((InBuff(intTopSuffix) = 76) Or (InBuff(intTopSuffix) = &H42)) And ((InBuff(intTopSuffix + 1) = 48) Or (InBuff(intTopSuffix + 1) = 49))) And ((InBuff(intTopSuffix + 2) = 48) Or (InBuff(intTopSuffix + 2) = 49) Or (InBuff(intTopSuffix + 2) = 50) Or (InBuff(intTopSuffix + 2) = 51) Or (InBuff(intTopSuffix + 2) = 52) Or (InBuff(intTopSuffix + 2) = 53) Or (InBuff(intTopSuffix + 2) = 54) Or (InBuff(intTopSuffix + 2) = 55) Or (InBuff(intTopSuffix + 2) = 56) Or (InBuff(intTopSuffix + 2) = 57))) And (InBuff(intTopSuffix + 3) = 13)) And (InBuff(intTopSuffix + 4) = 10)) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
             'シリアル番号確認(得られた値のデータ表記)
         ElseIf (((((((InBuff(intTopSuffix) = 76) Or (InBuff(intTopSuffix) = &H42)) And ((InBuff(intTopSuffix + 1) = 49) Or (InBuff(intTopSuffix + 1) = 50))) And ((InBuff(intTopSuffix + 2) = 48) Or (InBuff(intTopSuffix + 2) = 49) Or (InBuff(intTopSuffix + 2) = 50) Or (InBuff(intTopSuffix + 2) = 51) Or (InBuff(intTopSuffix + 2) = 52) Or (InBuff(intTopSuffix + 2) = 53) Or (InBuff(intTopSuffix + 2) = 54) Or (InBuff(intTopSuffix + 2) = 55) Or (InBuff(intTopSuffix + 2) = 56) Or (InBuff(intTopSuffix + 2) = 57))) And (InBuff(intTopSuffix + 3) = 65)) And (InBuff(intTopSuffix + 4) = 13)) And (InBuff(intTopSuffix + 5) = 10)) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
             'CA時間の読み込み
         ElseIf ((((InBuff(intTopSuffix) = 79) Or (InBuff(intTopSuffix) = &H30) Or (InBuff(intTopSuffix) = &H31) Or (InBuff(intTopSuffix) = &H32) Or (InBuff(intTopSuffix) = &H33) Or (InBuff(intTopSuffix) = &H34) Or (InBuff(intTopSuffix) = &H35)) And ((InBuff(intTopSuffix + 1) = 70) Or (InBuff(intTopSuffix + 1) = 48) Or (InBuff(intTopSuffix + 1) = 49) Or (InBuff(intTopSuffix + 1) = 50) Or (InBuff(intTopSuffix + 1) = 51) Or (InBuff(intTopSuffix + 1) = 52) Or (InBuff(intTopSuffix + 1) = 53) Or (InBuff(intTopSuffix + 1) = 54) Or (InBuff(intTopSuffix + 1) = 55) Or (InBuff(intTopSuffix + 1) = 56) Or (InBuff(intTopSuffix + 1) = 57))) And ((InBuff(intTopSuffix + 2) = 70) And ((InBuff(intTopSuffix + 3) = 13) And (InBuff(intTopSuffix + 4) = 10) Or (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10)))) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
             'コントロール禁止により送られてくる値
         ElseIf ((((InBuff(intTopSuffix) = 79) Or (InBuff(intTopSuffix) = &H30) Or (InBuff(intTopSuffix) = &H31) Or (InBuff(intTopSuffix) = &H32) Or (InBuff(intTopSuffix) = &H33) Or (InBuff(intTopSuffix) = &H34) Or (InBuff(intTopSuffix) = &H35) Or (InBuff(intTopSuffix) = &H36) Or (InBuff(intTopSuffix) = &H37) Or (InBuff(intTopSuffix) = &H38) Or (InBuff(intTopSuffix) = &H39)) And ((InBuff(intTopSuffix + 1) = 70) Or (InBuff(intTopSuffix + 1) = 48) Or (InBuff(intTopSuffix + 1) = 49) Or (InBuff(intTopSuffix + 1) = 50) Or (InBuff(intTopSuffix + 1) = 51) Or (InBuff(intTopSuffix + 1) = 52) Or (InBuff(intTopSuffix + 1) = 53) Or (InBuff(intTopSuffix + 1) = 54) Or (InBuff(intTopSuffix + 1) = 55) Or (InBuff(intTopSuffix + 1) = 56) Or (InBuff(intTopSuffix + 1) = 57))) And ((InBuff(intTopSuffix + 2) = 70) And (InBuff(intTopSuffix + 3) = 13) And (InBuff(intTopSuffix + 4) = 10) Or (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10))) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
         ElseIf (((InBuff(intTopSuffix) = 79) And (InBuff(intTopSuffix + 1) = 78) And (InBuff(intTopSuffix + 2) = 13) And (InBuff(intTopSuffix + 3) = 10)) Or ((InBuff(intTopSuffix) = 79) And (InBuff(intTopSuffix + 1) = 70) And (InBuff(intTopSuffix + 2) = 70) And (InBuff(intTopSuffix + 3) = 13) And (InBuff(intTopSuffix + 4) = 10))) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
         ElseIf ((((InBuff(intTopSuffix) = 48) Or (InBuff(intTopSuffix) = 49) Or (InBuff(intTopSuffix) = 50) Or (InBuff(intTopSuffix) = 51) Or (InBuff(intTopSuffix) = 52) Or (InBuff(intTopSuffix) = 53) Or (InBuff(intTopSuffix) = 54) Or (InBuff(intTopSuffix) = 55) Or (InBuff(intTopSuffix) = 56) Or (InBuff(intTopSuffix) = 57)) And (InBuff(intTopSuffix + 1) = 13)) And (InBuff(intTopSuffix + 2) = 10)) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
         ElseIf ((((InBuff(intTopSuffix) = 48) Or (InBuff(intTopSuffix) = 49) Or (InBuff(intTopSuffix) = 50) Or (InBuff(intTopSuffix) = 51) Or (InBuff(intTopSuffix) = 52) Or (InBuff(intTopSuffix) = 53) Or (InBuff(intTopSuffix) = 54) Or (InBuff(intTopSuffix) = 55) Or (InBuff(intTopSuffix) = 56) Or (InBuff(intTopSuffix) = 57)) And ((InBuff(intTopSuffix + 1) = 48) Or (InBuff(intTopSuffix + 1) = 49) Or (InBuff(intTopSuffix + 1) = 50) Or (InBuff(intTopSuffix + 1) = 51) Or (InBuff(intTopSuffix + 1) = 52) Or (InBuff(intTopSuffix + 1) = 53) Or (InBuff(intTopSuffix + 1) = 54) Or (InBuff(intTopSuffix + 1) = 55) Or (InBuff(intTopSuffix + 1) = 56) Or (InBuff(intTopSuffix + 1) = 57)) And ((InBuff(intTopSuffix + 2) = 48) Or (InBuff(intTopSuffix + 2) = 49) Or (InBuff(intTopSuffix + 2) = 50) Or (InBuff(intTopSuffix + 2) = 51) Or (InBuff(intTopSuffix + 2) = 52) Or (InBuff(intTopSuffix + 2) = 53) Or (InBuff(intTopSuffix + 2) = 54) Or (InBuff(intTopSuffix + 2) = 55) Or (InBuff(intTopSuffix + 2) = 56) Or (InBuff(intTopSuffix + 2) = 57)) And (InBuff(intTopSuffix + 3) = 13)) And (InBuff(intTopSuffix + 4) = 10)) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
         ElseIf ((((InBuff(intTopSuffix) = 48) Or (InBuff(intTopSuffix) = 49) Or (InBuff(intTopSuffix) = 50) Or (InBuff(intTopSuffix) = 51) Or (InBuff(intTopSuffix) = 52) Or (InBuff(intTopSuffix) = 53) Or (InBuff(intTopSuffix) = 54) Or (InBuff(intTopSuffix) = 55) Or (InBuff(intTopSuffix) = 56) Or (InBuff(intTopSuffix) = 57)) And ((InBuff(intTopSuffix + 1) = 48) Or (InBuff(intTopSuffix + 1) = 49) Or (InBuff(intTopSuffix + 1) = 50) Or (InBuff(intTopSuffix + 1) = 51) Or (InBuff(intTopSuffix + 1) = 52) Or (InBuff(intTopSuffix + 1) = 53) Or (InBuff(intTopSuffix + 1) = 54) Or (InBuff(intTopSuffix + 1) = 55) Or (InBuff(intTopSuffix + 1) = 56) Or (InBuff(intTopSuffix + 1) = 57)) And ((InBuff(intTopSuffix + 2) = 48) Or (InBuff(intTopSuffix + 2) = 49) Or (InBuff(intTopSuffix + 2) = 50) Or (InBuff(intTopSuffix + 2) = 51) Or (InBuff(intTopSuffix + 2) = 52) Or (InBuff(intTopSuffix + 2) = 53) Or (InBuff(intTopSuffix + 2) = 54) Or (InBuff(intTopSuffix + 2) = 55) Or (InBuff(intTopSuffix + 2) = 56) Or (InBuff(intTopSuffix + 2) = 57)) And ((InBuff(intTopSuffix + 3) = 48) Or (InBuff(intTopSuffix + 3) = 49) Or (InBuff(intTopSuffix + 3) = 50) Or (InBuff(intTopSuffix + 3) = 51) Or (InBuff(intTopSuffix + 3) = 52) Or (InBuff(intTopSuffix + 3) = 53) Or (InBuff(intTopSuffix + 3) = 54) Or (InBuff(intTopSuffix + 3) = 55) Or (InBuff(intTopSuffix + 3) = 56) Or (InBuff(intTopSuffix + 3) = 57)) And ((InBuff(intTopSuffix + 4) = 48) Or (InBuff(intTopSuffix + 4) = 49) Or (InBuff(intTopSuffix + 4) = 50) Or (InBuff(intTopSuffix + 4) = 51) Or (InBuff(intTopSuffix + 4) = 52) Or (InBuff(intTopSuffix + 4) = 53) Or (InBuff(intTopSuffix + 4) = 54) Or (InBuff(intTopSuffix + 4) = 55) Or (InBuff(intTopSuffix + 4) = 56) Or (InBuff(intTopSuffix + 4) = 57)) And ((InBuff(intTopSuffix + 5) = 48) Or (InBuff(intTopSuffix + 5) = 49) Or (InBuff(intTopSuffix + 5) = 50) Or (InBuff(intTopSuffix + 5) = 51) Or (InBuff(intTopSuffix + 5) = 52) Or (InBuff(intTopSuffix + 5) = 53) Or (InBuff(intTopSuffix + 5) = 54) Or (InBuff(intTopSuffix + 5) = 55) Or (InBuff(intTopSuffix + 5) = 56) Or (InBuff(intTopSuffix + 5) = 57)) And (InBuff(intTopSuffix + 6) = 13)) And (InBuff(intTopSuffix + 7) = 10)) Then
-            ans = 0
+            ans = RF_VAL_OK
             Call Uart_Read_Val(intTopSuffix, CmdLen)
         Else
             '第1引数は１を返したとき、第2引数はエラーに飛ぶ
-            ans = 1
+            ans = RF_VAL_NG
         End If
 
         RfOKorNG = ans

@@ -11,7 +11,7 @@ Partial Public Class Form1
         ' Only read replies update controls. The buffers are cleared after every call, write or
         ' read, so data from one item never carries into the next. BinUartVal bytes are treated as
         ' single decimal digits.
-        If Uart_WriteRead = 1 Then 'デ−タ反映処理
+        If Uart_WriteRead = UART_READ Then 'デ−タ反映処理
 
             Select Case Uart_Items
                 Case 0 'カレントCh処理
@@ -149,8 +149,8 @@ Partial Public Class Form1
         StrUartVal = ""
         ' After this both buffers are always 300 zero bytes, so any position a reply does not fill
         ' reads as 0.
-        UartVal = Enumerable.Repeat((CByte(0)), 300).ToArray
-        BinUartVal = Enumerable.Repeat((CByte(0)), 300).ToArray
+        UartVal = Enumerable.Repeat(CByte(0), INBUFF_SIZE).ToArray
+        BinUartVal = Enumerable.Repeat(CByte(0), INBUFF_SIZE).ToArray
     End Sub
 
     Private Sub WRITE_SW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WRITE_SW.Click
@@ -195,7 +195,7 @@ Partial Public Class Form1
         ' ten characters at reply positions 9–18 are appended to SoundSetModel, which is not
         ' cleared here. InBuff must hold at least 19 bytes or the loop throws.
         If SoundVerCheck = 1 Then
-            UartStr = Uart_SetItem(0, 0)
+            UartStr = Uart_SetItem(0, UART_WRITE)
 
             Result = SetRfUnitCmd(UartStr, True)
             If Result <> 0 Then GoTo ERR18
@@ -208,7 +208,7 @@ Partial Public Class Form1
             ' sent only after every setting was accepted; the first failure jumps out before the
             ' save.
             For idx = 0 To 15
-                UartStr = Uart_SetItem(idx, 0)
+                UartStr = Uart_SetItem(idx, UART_WRITE)
 
                 Result = SetRfUnitCmd(UartStr, True)
                 If Result <> 0 Then GoTo ERR18
@@ -267,7 +267,7 @@ Partial Public Class Form1
         ' Reading stops at item 14 because the save command (item 15) has no read counterpart.
         For idx = 0 To 14 Step 1
 
-            UartStr = Uart_SetItem(idx, 1)
+            UartStr = Uart_SetItem(idx, UART_READ)
 
             Result = SetRfUnitCmd(UartStr, True)
             If Result <> 0 Then GoTo ERR18
@@ -424,7 +424,7 @@ Partial Public Class Form1
         ' On Error GoTo ERR17
         OpenPort()
 
-        UartStr = Uart_SetItem(100, 1)
+        UartStr = Uart_SetItem(100, UART_READ)
 
         Result = SetRfUnitCmd(UartStr, True)
         If Result <> 0 Then GoTo ERR18
@@ -483,7 +483,7 @@ Partial Public Class Form1
         ' On Error GoTo ERR17
         OpenPort()
 
-        UartStr = Uart_SetItem(101, 1)
+        UartStr = Uart_SetItem(101, UART_READ)
 
         Result = SetRfUnitCmd(UartStr, True)
         If Result <> 0 Then GoTo ERR18
@@ -510,7 +510,7 @@ Partial Public Class Form1
 
         SetItemBuff = ""
 
-        If WriteRead = 0 Then
+        If WriteRead = UART_WRITE Then
             Select Case UartItems
                     ' **********************************************************************************
                     ''通常表示
