@@ -9,10 +9,10 @@ Partial Public Class Form1
     Private Sub Sound_File_Open()
         Dim intFileNo, intFileCasteTime, intTotalReadSize As Integer
         Dim ErrCode As Short
-        Dim strTtile As String
+        Dim strTitle As String
         Dim strLine As String
         Dim FileNames(2) As String ' ファイルのフルパス名
-        Dim objReader As OpenFileDialog = New OpenFileDialog()
+        Dim objFileDialog As OpenFileDialog = New OpenFileDialog()
 
         On Error GoTo ErrorLvProc
 
@@ -26,7 +26,7 @@ Partial Public Class Form1
             End If
 
             ' 初期値の設定
-            With objReader
+            With objFileDialog
                 .RestoreDirectory = True
                 .Filter = "音声ファイル (*.txt)|*.txt|全てのファイル (*.*)|*.*"
 
@@ -106,7 +106,7 @@ Partial Public Class Form1
             ' reported as a wrong format.
             Select Case System.IO.Path.GetExtension(FileNames(intCntFile2))
                 Case ".txt"
-                    strTtile = ""
+                    strTitle = ""
                     Do While Not EOF(intFileNo)
                         strLine = LineInput(intFileNo)
 
@@ -121,9 +121,9 @@ Partial Public Class Form1
                                 '組み合せ音声
                                 SoundCombFile = True
                                 SoundModel = Mid(strLine, 32, 10)
-                                strTtile = Mid(strLine, 18, 13)
+                                strTitle = Mid(strLine, 18, 13)
                                 'データセクションセット
-                                ErrCode = SetSoundSection(strTtile)
+                                ErrCode = SetSoundSection(strTitle)
                                 If ErrCode = 0 Then GoTo SizeOverErrorProc
                             Else
                                 SoundCombFile = False
@@ -135,7 +135,7 @@ Partial Public Class Form1
                             If VB.Left(strLine, 17) = "AlOne_Voice_Data_" And intFileCasteTime = 1 Then
                                 ' An optional second line "AlOne_Voice_Data_" supplies a
                                 ' one-character title in place of the header's 13 characters.
-                                strTtile = Mid(strLine, 18, 1)
+                                strTitle = Mid(strLine, 18, 1)
                             Else
                                 ''データ格納(SoundReadData)
                                 ErrCode = SetSoundRdData(strLine, intTotalReadSize)
@@ -156,7 +156,7 @@ Partial Public Class Form1
 
                     ' Zero means more files than the header allows, or no room left in the data
                     ' area.
-                    ErrCode = SetSoundWtData(strTtile, intTotalReadSize)
+                    ErrCode = SetSoundWtData(strTitle, intTotalReadSize)
                     If ErrCode = 0 Then GoTo SizeOverErrorProc
                     ' Reset per file so the next file's first line is checked as a header and its
                     ' data starts at SoundReadData(0).
@@ -175,7 +175,7 @@ Partial Public Class Form1
         'データSUM計算＆セット
         setSoundCode()
         'ProgMemoryBar 更新
-        ProgMemoryBerState(SoundSetSize)
+        ProgMemoryBarState(SoundSetSize)
 
 
         FileClose(intFileNo)
@@ -191,8 +191,8 @@ ErrorLvProc:
 SizeOverErrorProc:
         '音声データ変数初期化
         SoundFileAll_Init()
-        '容量状態（ProgMemoryBerState）初期化
-        ProgMemoryBerState_Init()
+        '容量状態（ProgMemoryBarState）初期化
+        ProgMemoryBarState_Init()
         '処理音声部①状態枠色指示クリア
         TextBox_Frame_border_init()
         MessageBox.Show("ファイルサイズがオーバーしています。", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -202,8 +202,8 @@ ErrorExitProc:
         FileClose(intFileNo)
         '音声データ変数初期化
         SoundFileAll_Init()
-        '容量状態（ProgMemoryBerState）初期化
-        ProgMemoryBerState_Init()
+        '容量状態（ProgMemoryBarState）初期化
+        ProgMemoryBarState_Init()
         '処理音声部①状態枠色指示クリア
         TextBox_Frame_border_init()
         ' SoundCombFile is False only when the header was not recognised. Every other load failure
@@ -247,7 +247,7 @@ Exit_Int:
         SoundWriteData = Enumerable.Repeat(CByte(0), SOUND_MAX_SIZE).ToArray 'Arrayデータを初期化
         SoundReadData = Enumerable.Repeat(CByte(0), SOUND_MAX_SIZE).ToArray 'Arrayデータを初期化
     End Sub
-    Private Sub ProgMemoryBerState_Init()
+    Private Sub ProgMemoryBarState_Init()
         '初期化
         ProgMemoryBar.Maximum = 0
         ProgMemoryBar.Value = 0
@@ -471,8 +471,8 @@ SoundDataOverProc:
         Return (0)
     End Function
 
-    Private Sub setSoundText(ByVal txtNmber As Short, ByVal txtName As String)
-        Select Case txtNmber
+    Private Sub setSoundText(ByVal txtNumber As Short, ByVal txtName As String)
+        Select Case txtNumber
             Case 1
                 txtSound001.Text = txtName
                 If FileStateText = False Then
@@ -493,7 +493,7 @@ SoundDataOverProc:
         End Select
     End Sub
 
-    Private Sub ProgMemoryBerState(ByVal NowValue As Integer)
+    Private Sub ProgMemoryBarState(ByVal NowValue As Integer)
 
         ' A ProgressBar throws if Value exceeds Maximum. SetSoundWtData keeps SoundSetSize within
         ' this usable size.
@@ -561,10 +561,10 @@ Exit_Int:
         Dim ErrCode As Short
         Dim RetSize As Integer
         Dim Command, RcvSize As Short
-        Dim BerVal, MaxVal As Integer
+        Dim BarVal, MaxVal As Integer
 
 
-        SetBaudRat(115200)
+        SetBaudRate(115200)
         OutBuffStr = ""
 
         On Error GoTo ErrorLvProc
@@ -577,16 +577,16 @@ Exit_Int:
         ''アニメーション処理
         If SoundSectionFlg <> True Then
             MaxVal = 100
-            BerVal = 50
+            BarVal = 50
             '全体消去
         Else
             ' Without a loaded section the bar runs 0..100. Otherwise it is scaled to the flash
             ' size.
             MaxVal = SoundFlashSize
-            BerVal = SoundFlashSize \ 2
+            BarVal = SoundFlashSize \ 2
         End If
 
-        ProgWriteBerState(0, MaxVal)
+        ProgWriteBarState(0, MaxVal)
 
         Command = 13
         ' Every text command here expects a reply of RcvSize = Command + 4 bytes, and Command
@@ -601,7 +601,7 @@ Exit_Int:
         ' The connect command succeeds on code 3, unlike the others, which expect 0.
         If ErrCode <> RF_VAL_CT Then GoTo SoundErase_ng '(Ret_NG)
 
-        ProgWriteBerState(BerVal, MaxVal)
+        ProgWriteBarState(BarVal, MaxVal)
 
         Command = 21
         RcvSize = 25
@@ -613,7 +613,7 @@ Exit_Int:
         ErrCode = RfOKorNG(Command)
         If ErrCode <> 0 Then GoTo SoundErase_ng '(Ret_NG)
 
-        ProgWriteBerState(MaxVal, MaxVal)
+        ProgWriteBarState(MaxVal, MaxVal)
 
         SoundErase = ErrCode
         GoTo Exit_Int
@@ -627,7 +627,7 @@ Exit_Int:
 
     End Function
 
-    Private Sub ProgWriteBerState(ByVal NowValue As Integer, ByVal MaxValue As Integer)
+    Private Sub ProgWriteBarState(ByVal NowValue As Integer, ByVal MaxValue As Integer)
 
         ProgWriteBar.Maximum = MaxValue
         ProgWriteBar.Value = NowValue
@@ -652,7 +652,7 @@ Exit_Int:
         Dim i As Short
         Dim ErrCode As Short
 
-        SetBaudRat(115200)
+        SetBaudRate(115200)
         OutBuffStr = ""
 
         On Error GoTo ErrorLvProc
@@ -693,7 +693,7 @@ Exit_Int:
 
         ''
         ''プログレスバー
-        ProgWriteBerState(ReadVal, FullVal)
+        ProgWriteBarState(ReadVal, FullVal)
         Do While ReadVal < FullVal
             ResCount = 0
             Do
@@ -761,7 +761,7 @@ Exit_Int:
 
             ReadVal = ReadVal + MaxVal
 
-            ProgWriteBerState(ReadVal, FullVal)
+            ProgWriteBarState(ReadVal, FullVal)
         Loop
 
         ''
@@ -870,7 +870,7 @@ Exit_Int:
         Dim RetSize As Integer
         Dim Command, RcvSize As Short
 
-        SetBaudRat(115200)
+        SetBaudRate(115200)
         OutBuffStr = ""
         On Error GoTo ErrorLvProc
         OpenPort()
@@ -880,7 +880,7 @@ Exit_Int:
         End If
 
 
-        ProgWriteBerState(0, SoundFlashSize)
+        ProgWriteBarState(0, SoundFlashSize)
 
         Command = 9
         RcvSize = 13
@@ -893,7 +893,7 @@ Exit_Int:
         ' The device compares its own checksum with the image and answers 0 when they match.
         If ErrCode <> 0 Then GoTo SoundCheckSum_ng
 
-        ProgWriteBerState(SoundFlashSize, SoundFlashSize)
+        ProgWriteBarState(SoundFlashSize, SoundFlashSize)
 
         SoundCheckSum = ErrCode
         GoTo Exit_Int
@@ -967,7 +967,7 @@ Exit_Int:
 Exit_Int:
         ' Every path ends here, so the bar is reset and the controls disabled above are always
         ' re-enabled.
-        ProgWriteBerState(0, 0)
+        ProgWriteBarState(0, 0)
 
 
         TabControl1.Enabled = True

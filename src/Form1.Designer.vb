@@ -11,7 +11,7 @@ Partial Class Form1
         Me.Ver_Text = New System.Windows.Forms.Label
         Me.MSComm1 = New System.IO.Ports.SerialPort(Me.components)
         Me.CH_Name = New System.Windows.Forms.ComboBox
-        Me.RX_Frep = New System.Windows.Forms.TextBox
+        Me.RX_Freq = New System.Windows.Forms.TextBox
         Me.TX_Freq = New System.Windows.Forms.TextBox
         Me.Label1 = New System.Windows.Forms.Label
         Me.Label2 = New System.Windows.Forms.Label
@@ -128,15 +128,15 @@ Partial Class Form1
         Me.CH_Name.Size = New System.Drawing.Size(48, 20)
         Me.CH_Name.TabIndex = 2
         '
-        'RX_Frep
+        'RX_Freq
         '
-        Me.RX_Frep.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.RX_Frep.Location = New System.Drawing.Point(160, 44)
-        Me.RX_Frep.Multiline = True
-        Me.RX_Frep.Name = "RX_Frep"
-        Me.RX_Frep.Size = New System.Drawing.Size(80, 20)
-        Me.RX_Frep.TabIndex = 28
-        Me.RX_Frep.TabStop = False
+        Me.RX_Freq.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.RX_Freq.Location = New System.Drawing.Point(160, 44)
+        Me.RX_Freq.Multiline = True
+        Me.RX_Freq.Name = "RX_Freq"
+        Me.RX_Freq.Size = New System.Drawing.Size(80, 20)
+        Me.RX_Freq.TabIndex = 28
+        Me.RX_Freq.TabStop = False
         '
         'TX_Freq
         '
@@ -508,7 +508,7 @@ Partial Class Form1
         Me.GroupBox1.Controls.Add(Me.Label1)
         Me.GroupBox1.Controls.Add(Me.TX_Freq)
         Me.GroupBox1.Controls.Add(Me.Label2)
-        Me.GroupBox1.Controls.Add(Me.RX_Frep)
+        Me.GroupBox1.Controls.Add(Me.RX_Freq)
         Me.GroupBox1.Controls.Add(Me.CH_Name)
         Me.GroupBox1.Controls.Add(Me.Simp_Rb)
         Me.GroupBox1.Location = New System.Drawing.Point(8, 8)

@@ -97,8 +97,8 @@ Partial Public Class Form1
         With COM_Set
             .DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
             .FlatStyle = FlatStyle.Flat
-            Dim idx As ManagementClass = New ManagementClass("Win32_PnPEntity")
-            For Each device As ManagementObject In idx.GetInstances()
+            Dim pnpEntityClass As ManagementClass = New ManagementClass("Win32_PnPEntity")
+            For Each device As ManagementObject In pnpEntityClass.GetInstances()
                 Dim name_str As String = CStr(device.GetPropertyValue("Caption"))
                 ' "USB Serial Port (" is 17 characters, so Substring(17, ...) starts at "COM".
                 ' Example: "USB Serial Port (COM12)" yields "COM12". Ports numbered 100 and above
@@ -133,7 +133,7 @@ Partial Public Class Form1
     'グループを選択できるように
     Private Sub init_group_name_index()
         '渡った値を認識するためのAddHandler
-        AddHandler GR_Name.SelectedIndexChanged, AddressOf GROUP_freq_txet
+        AddHandler GR_Name.SelectedIndexChanged, AddressOf GROUP_freq_text
         'ドロップダウンリスト型を指定
         GR_Name.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
 
@@ -141,7 +141,7 @@ Partial Public Class Form1
         Dim i As Short
         ' The index equals the group number: 0 is "OFF", 1 to 9 are "01" to "09", and 10 to 50 are
         ' shown as is. The handler is added above, so setting SelectedIndex below already runs
-        ' GROUP_freq_txet for the initial selection.
+        ' GROUP_freq_text for the initial selection.
         For i = 0 To 50
             If (i > 0 And i < 10) Then
                 DummyVal = "0" + Trim(Str(i))
@@ -356,7 +356,7 @@ Partial Public Class Form1
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     '//通信速度の設定
     '***********************************************************************/
-    Private Sub SetBaudRat(ByRef Rate As Integer)
+    Private Sub SetBaudRate(ByRef Rate As Integer)
         '//通信速度を設定
         MSComm1.BaudRate = Rate
         MSComm1.DataBits = 8
@@ -394,7 +394,7 @@ Partial Public Class Form1
         Dim RcvOkSize As Short
         ' Line settings are applied on every call and must match the unit: 115200 baud, 8 data
         ' bits, no parity, one stop bit and no handshake.
-        Call SetBaudRat(115200)
+        Call SetBaudRate(115200)
 
         OutBuffStr = ""
         ' The reply is tested in InBuff from offset SndSize, and at least RcvOkSize bytes must

@@ -184,7 +184,7 @@ Partial Public Class Form1
         Dim Result As Short
         Dim UartStr As String
 
-        SetBaudRat(115200)
+        SetBaudRate(115200)
 
         OutBuffStr = ""
 
@@ -258,7 +258,7 @@ Partial Public Class Form1
         Dim Result As Short
         Dim UartStr As String
 
-        SetBaudRat(115200)
+        SetBaudRate(115200)
 
         OutBuffStr = ""
         ' On Error GoTo ERR17
@@ -326,11 +326,11 @@ Partial Public Class Form1
         Thread.Sleep(0)
     End Function
 
-    Private Function Reset_SetItem(ByRef TabIndex As Byte) As Byte
+    Private Function Reset_SetItem(ByRef ItemIndex As Byte) As Byte
 
         ' On Error GoTo Err19
 
-        Select Case TabIndex
+        Select Case ItemIndex
             Case 0
                 Thread.Sleep(0)
             ' Case 1 runs before case 2, so the channel index is reset in the simplex list.
@@ -414,11 +414,11 @@ Partial Public Class Form1
     Private Sub START_SW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
 
-    Private Function ReadRoopRoutine() As Short
+    Private Function ReadLoopRoutine() As Short
         Dim Result As Short
         Dim UartStr As String
 
-        SetBaudRat(115200)
+        SetBaudRate(115200)
 
         OutBuffStr = ""
         ' On Error GoTo ERR17
@@ -429,25 +429,25 @@ Partial Public Class Form1
         Result = SetRfUnitCmd(UartStr, True)
         If Result <> 0 Then GoTo ERR18
 
-        ReadRoopRoutine = 0
+        ReadLoopRoutine = 0
         GoTo Routine_end
 
         ERR17:
-        ReadRoopRoutine = 1
+        ReadLoopRoutine = 1
         GoTo Routine_end
 
         ERR18:
-        ReadRoopRoutine = 1
+        ReadLoopRoutine = 1
 
         Routine_end:
         ClosePort()
     End Function
 
-    Private Sub ReadRoop_TimerrSet()
+    Private Sub ReadLoop_TimerSet()
 
     End Sub
 
-    Private Sub ReadRoop_Result()
+    Private Sub ReadLoop_Result()
 
     End Sub
 
@@ -477,7 +477,7 @@ Partial Public Class Form1
         Dim Result As Short
         Dim UartStr As String
 
-        SetBaudRat(115200)
+        SetBaudRate(115200)
 
         OutBuffStr = ""
         ' On Error GoTo ERR17
@@ -687,16 +687,16 @@ Partial Public Class Form1
         Dim ch_num As Short
         Dim put_msg As String
 
-        RemoveHandler CH_Name.SelectedIndexChanged, AddressOf TX_freq_txet
-        AddHandler CH_Name.SelectedIndexChanged, AddressOf TX_freq_txet
-        RemoveHandler CH_Name.SelectedIndexChanged, AddressOf RX_freq_txet
-        AddHandler CH_Name.SelectedIndexChanged, AddressOf RX_freq_txet
+        RemoveHandler CH_Name.SelectedIndexChanged, AddressOf TX_freq_text
+        AddHandler CH_Name.SelectedIndexChanged, AddressOf TX_freq_text
+        RemoveHandler CH_Name.SelectedIndexChanged, AddressOf RX_freq_text
+        AddHandler CH_Name.SelectedIndexChanged, AddressOf RX_freq_text
         CH_Name.DropDownStyle = ComboBoxStyle.DropDownList
         CH_Sub_Name.Enabled = False
 
         put_msg = ""
 
-        ' These lists fix the index ranges that TX_freq_txet, RX_freq_txet and Uart_Read_State
+        ' These lists fix the index ranges that TX_freq_text, RX_freq_text and Uart_Read_State
         ' rely on. Simplex puts L01–L09 at 0–8 and b01–b11 at 9–19. Semi-duplex puts L10–L18 at
         ' 0–8 and b12–b29 at 9–26. Changing the order or length breaks those mappings.
         If Simp_Rb.Checked = True Then
@@ -744,97 +744,97 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub TX_freq_txet(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TX_freq_text(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim freq_unit As String
-        Dim frep_num As Short
-        Dim frep_str As String
-        Dim frep_idx As Short
+        Dim freq_num As Short
+        Dim freq_str As String
+        Dim freq_idx As Short
 
         TX_Freq.ReadOnly = True
-        frep_idx = CH_Name.SelectedIndex
+        freq_idx = CH_Name.SelectedIndex
 
         If Simp_Rb.Checked = True Then
             ' In simplex, indexes 0–8 give 2000 plus 125 per step, so index 3 shows 422.2375MHz.
             ' Indexes 9–19 restart at 500: index 9 shows 422.0500MHz and index 19 shows
             ' 422.1750MHz. The extra "0" for 9–12 keeps four decimal places while the number is
             ' below 1000.
-            If frep_idx > 8 And frep_idx < 13 Then
-                frep_str = "422.0"
+            If freq_idx > 8 And freq_idx < 13 Then
+                freq_str = "422.0"
             Else
-                frep_str = "422."
+                freq_str = "422."
             End If
 
-            If frep_idx > 0 And frep_idx < 9 Then
-                frep_num = frep_idx * 125 + 2000
-            ElseIf frep_idx > 8 And frep_idx < 20 Then
-                frep_num = (frep_idx - 9) * 125 + 500
+            If freq_idx > 0 And freq_idx < 9 Then
+                freq_num = freq_idx * 125 + 2000
+            ElseIf freq_idx > 8 And freq_idx < 20 Then
+                freq_num = (freq_idx - 9) * 125 + 500
             Else
-                frep_num = 2000
+                freq_num = 2000
             End If
         Else '分割後
             ' In semi-duplex, indexes 0–8 give 440.2625–440.3625MHz. Indexes 9–26 give 250 plus
             ' 125 per step, and 9–14 (250–875) need the padding "0"; index 14 shows 440.0875MHz.
-            If frep_idx > 8 And frep_idx < 15 Then
-                frep_str = "440.0"
+            If freq_idx > 8 And freq_idx < 15 Then
+                freq_str = "440.0"
             Else
-                frep_str = "440."
+                freq_str = "440."
             End If
 
-            If frep_idx > 0 And frep_idx < 9 Then
-                frep_num = frep_idx * 125 + 2625
-            ElseIf frep_idx > 8 And frep_idx < 27 Then
-                frep_num = (frep_idx - 9) * 125 + 250
+            If freq_idx > 0 And freq_idx < 9 Then
+                freq_num = freq_idx * 125 + 2625
+            ElseIf freq_idx > 8 And freq_idx < 27 Then
+                freq_num = (freq_idx - 9) * 125 + 250
             Else
-                frep_num = 2625
+                freq_num = 2625
             End If
         End If
         freq_unit = "MHz"
 
-        TX_Freq.Text = frep_str & frep_num & freq_unit
+        TX_Freq.Text = freq_str & freq_num & freq_unit
     End Sub
 
-    Private Sub RX_freq_txet(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RX_freq_text(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim freq_unit As String
-        Dim frep_num As Short
-        Dim frep_str As String
-        Dim frep_idx As Short
+        Dim freq_num As Short
+        Dim freq_str As String
+        Dim freq_idx As Short
 
-        RX_Frep.ReadOnly = True
-        frep_idx = CH_Name.SelectedIndex
+        RX_Freq.ReadOnly = True
+        freq_idx = CH_Name.SelectedIndex
         If Simp_Rb.Checked = True Then
-            If frep_idx > 8 And frep_idx < 13 Then
-                frep_str = "422.0"
+            If freq_idx > 8 And freq_idx < 13 Then
+                freq_str = "422.0"
             Else
-                frep_str = "422."
+                freq_str = "422."
             End If
 
-            If frep_idx > 0 And frep_idx < 9 Then
-                frep_num = frep_idx * 125 + 2000
-            ElseIf frep_idx > 8 And frep_idx < 20 Then
-                frep_num = (frep_idx - 9) * 125 + 500
+            If freq_idx > 0 And freq_idx < 9 Then
+                freq_num = freq_idx * 125 + 2000
+            ElseIf freq_idx > 8 And freq_idx < 20 Then
+                freq_num = (freq_idx - 9) * 125 + 500
             Else
-                frep_num = 2000
+                freq_num = 2000
             End If
         Else
             ' Semi-duplex receive is 421.xxxx. Indexes 0–8 give 8125–9125 (index 8 shows
             ' 421.9125MHz) and 9–26 give 5750–7875. All are four digits, so no padding is needed.
             ' Simplex receive equals transmit.
-            frep_str = "421."
-            If frep_idx > 0 And frep_idx < 9 Then
-                frep_num = frep_idx * 125 + 8125
-            ElseIf frep_idx > 8 And frep_idx < 27 Then
-                frep_num = (frep_idx - 9) * 125 + 5750
+            freq_str = "421."
+            If freq_idx > 0 And freq_idx < 9 Then
+                freq_num = freq_idx * 125 + 8125
+            ElseIf freq_idx > 8 And freq_idx < 27 Then
+                freq_num = (freq_idx - 9) * 125 + 5750
             Else
-                frep_num = 8125
+                freq_num = 8125
             End If
         End If
 
         freq_unit = "MHz"
 
-        RX_Frep.Text = frep_str & frep_num & freq_unit
+        RX_Freq.Text = freq_str & freq_num & freq_unit
     End Sub
 
-    Private Sub GROUP_freq_txet(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GROUP_freq_text(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim put_msg As String
         Dim group_idx As Short
         Dim group_unit As String

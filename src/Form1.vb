@@ -37,7 +37,7 @@ Partial Public Class Form1
     ''' </summary>
     Friend WithEvents MSComm1 As System.IO.Ports.SerialPort
     Friend WithEvents CH_Name As System.Windows.Forms.ComboBox
-    Friend WithEvents RX_Frep As System.Windows.Forms.TextBox
+    Friend WithEvents RX_Freq As System.Windows.Forms.TextBox
     Friend WithEvents TX_Freq As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label

@@ -64,7 +64,7 @@ Public Class SettingsTests
         Using form As Form1 = FormTesting.Shown()
             Dim shown = Function(index As Integer)
                             form.CH_Name.SelectedIndex = index
-                            Return String.Join(" ", form.CH_Name.Text, form.TX_Freq.Text, form.RX_Frep.Text)
+                            Return String.Join(" ", form.CH_Name.Text, form.TX_Freq.Text, form.RX_Freq.Text)
                         End Function
             Assert.Equal(20, form.CH_Name.Items.Count)
             Assert.Equal("L04 422.2375MHz 422.2375MHz", shown(3))
