@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
-Imports Microsoft.Win32
 Imports VB = Microsoft.VisualBasic
-Imports System.Runtime.InteropServices
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

@@ -1,5 +1,4 @@
 Option Strict Off
-Imports System.IO.Ports
 Imports System.Management
 
 Partial Public Class Form1
