@@ -39,7 +39,7 @@ Partial Public Class Form1
         '受信バッファと送信パケットの確保
         UartVal = Enumerable.Repeat(CByte(0), INBUFF_SIZE).ToArray
         BinUartVal = Enumerable.Repeat(CByte(0), INBUFF_SIZE).ToArray
-        OutBuff1 = Enumerable.Repeat((CByte(0)), 264).ToArray
+        OutBuff1 = Enumerable.Repeat(CByte(0), 264).ToArray
         '音声データ変数初期化
         SoundFileAll_Init()
     End Sub
