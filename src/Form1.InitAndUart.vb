@@ -636,7 +636,7 @@ L10:
         For i = 0 To Uart_Val_Pos
             Ascval = UartVal(i)
             ' ASCII digits 48 to 57 become 0 to 9 in BinUartVal. Any other byte is appended to
-            ' StrUartVal as a character; StrUartVal is only appended to here, never reset.
+            ' StrUartVal as a character; Uart_Read_State clears StrUartVal once it has used it.
             If (Ascval >= 48) And (Ascval < 48 + 10) Then
                 BinVal = Ascval - 48
             Else
